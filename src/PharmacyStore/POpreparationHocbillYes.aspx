@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="POpreparationHocbillYes.aspx.vb"
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="POpreparationHocbillYes.aspx.vb"
     Inherits="PharmacyStore_POpreparationHocbillYes" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
@@ -14,6 +14,7 @@
     <script type="text/javascript" src="../jqueryui/js/jquery.dataTables.js"></script>
     <script src="../jqueryui/js/jquery-DT-pagination.js" type="text/javascript"></script>
     <link href="../CSS/jquery-DT-pagination.css" rel="stylesheet" type="text/css" />
+    <script type="text/javascript" src="../stubs/datetimepicker.js"></script>
     <script type="text/javascript">
 
          //----- used to avoid top jump while update panel with grid is posting back ----
@@ -32,9 +33,34 @@
          } function scrollToPostedTop(id) { if (!localStorage) return; var x = document.getElementById(id); if (!x) return; x.scrollTop = localStorage.getItem("postedScroll");
 
          }
-         
-         
-         
+
+         function ShowError(title, message) { alert(title + ': ' + message); }
+
+         //----- outlet look-up: LoadAjax's list of the outlets that hold the typed text, under the box ----
+         document.addEventListener('input', function (e) {
+             var box = e.target;
+             if (!box.classList.contains('divDicEnable')) return;
+             document.getElementById('hidOutletCode').value = '';
+             var filter = box.value, xhr = new XMLHttpRequest();
+             xhr.open('POST', 'POpreparationHocbillYes.aspx/LoadAjax');
+             xhr.setRequestHeader('Content-Type', 'application/json; charset=utf-8');
+             xhr.onload = function () {
+                 if (box.value === filter) document.getElementById('divOutletList').innerHTML = JSON.parse(xhr.responseText).d;
+             };
+             xhr.send(JSON.stringify({ paramData: { Type: 'Outlet', sFilter: filter} }));
+         });
+
+         function InsertOutlets(name, code) {
+             document.getElementById('txtOutletName').value = name;
+             document.getElementById('hidOutletName').value = name;
+             document.getElementById('hidOutletCode').value = code;
+             document.getElementById('divOutletList').innerHTML = '';
+         }
+
+         //----- hands over to the calling purchase-order page, which reads hidScreenAlter ----
+         function SwitchtoOPPreparationPage() {
+             if (window.parent !== window) window.parent.$('#CallingPageDiv').dialog('close');
+         }
     </script>
 </head>
 <body>
@@ -65,6 +91,7 @@
                 </asp:DropDownList>
                                 <input type="text" id="txtOutletName" runat="server" class="divDicEnable Mandatory"
                                     placeholder="Outlet" />
+                                <div id="divOutletList"></div>
                                 <input type="hidden" id="hidOutletName" runat="server" />
                                 <input type="hidden" id="hidOutletCode" runat="server" />
                 <asp:DropDownList ID="DRPorderCalc" runat="server" Style="width: 60%;">

@@ -125,6 +125,10 @@ Partial Class PharmacyStore_POpreparationHocbillYes
             _genfun.RunScript(Me, "ShowError('Warning','Save failed');", False)
         End Try
     End Sub
+    Protected Sub cmdClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdClose.Click
+        hidScreenAlter.Value = "N"
+        _genfun.RunScript(Me, "window.parent.$('#CallingPageDiv').dialog('close');", False)
+    End Sub
     Private Function ValidateEntries() As Boolean
         ' Starts as "N", so a failed check never leaves "Y" behind.
         hidScreenAlter.Value = "N"
