@@ -30,7 +30,7 @@ as_postgres() { runuser -u postgres -- psql -qtAc "$1"; }
   as_postgres "CREATE ROLE pharmacystore LOGIN PASSWORD 'pharmacystore'"
 [ -n "$(as_postgres "SELECT 1 FROM pg_database WHERE datname = 'pharmacystore'")" ] ||
   as_postgres "CREATE DATABASE pharmacystore OWNER pharmacystore"
-PGPASSWORD=pharmacystore psql -q -h 127.0.0.1 -U pharmacystore -d pharmacystore -f src/App_Data/schema.sql
+PGPASSWORD=pharmacystore PGOPTIONS=--client-min-messages=warning psql -q -h 127.0.0.1 -U pharmacystore -d pharmacystore -f src/App_Data/schema.sql
 
 dotnet build src/App.vbproj >"$run/build.log" 2>&1 || { cat "$run/build.log"; exit 1; }
 
