@@ -39,7 +39,6 @@ Partial Class PharmacyStore_POpreparationHocbillYes
     End Sub
     <WebMethod()> _
     Public Shared Function LoadAjax(ByVal paramData As Dictionary(Of String, String)) As String
-        Dim lbl As New LabResultBLL
         Dim dtList As New DataTable
         Dim strText As New StringBuilder
         strText.Append("")
